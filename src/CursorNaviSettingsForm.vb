@@ -48,23 +48,23 @@ Public Class CursorNaviSettingsForm
 
     Private Sub MK()
         AutoStartCheckBox.Checked = Config.Boot
-        NoWarpWhileAltCheckBox.Checked = Config.Awrp
-        NoWarpWhileDragCheckBox.Checked = Config.Dwrp
-        CursorHomeCheckBox.Checked = Config.CN
+        NoWarpWhileAltCheckBox.Checked = Config.WarpOnAlt
+        NoWarpWhileDragCheckBox.Checked = Config.WarpOnDrag
+        CursorHomeCheckBox.Checked = Config.HotkeyEnabled
         SetWintbr()
         ActiveWindowCheckBox.Checked = Config.Actv
         ActiveWindowKeyCombo.SelectedIndex = kid(Config.AWkys)
-        StartMenuCheckBox.Checked = Config.strt
-        CursorHomeKeyCombo.SelectedIndex = kid(Config.kys)
-        LeftPositionBox.Text = Config.sp.X
-        TopPositionBox.Text = Config.sp.Y
+        StartMenuCheckBox.Checked = Config.MoveToStartMenu
+        CursorHomeKeyCombo.SelectedIndex = kid(Config.Hotkey)
+        LeftPositionBox.Text = Config.HomePosition.X
+        TopPositionBox.Text = Config.HomePosition.Y
         ' Setting the controls above raises their change handlers, which set mdf, so the flag is
         ' cleared only after all of them are set.
         mdf = False
         '       以下、タスクバーの位置が変わった場合の再チェック
-        If Config.strt Then
+        If Config.MoveToStartMenu Then
             Dim ps = GetHomePosition()
-            If ps.Equals(Config.sp) = False Then
+            If ps.Equals(Config.HomePosition) = False Then
                 LeftPositionBox.Text = ps.X
                 TopPositionBox.Text = ps.Y
                 mdf = True
@@ -203,13 +203,13 @@ Public Class CursorNaviSettingsForm
             b = True
         End If
 
-        If Config.Awrp <> NoWarpWhileAltCheckBox.Checked Then
-            Config.Awrp = NoWarpWhileAltCheckBox.Checked
+        If Config.WarpOnAlt <> NoWarpWhileAltCheckBox.Checked Then
+            Config.WarpOnAlt = NoWarpWhileAltCheckBox.Checked
             b = True
         End If
 
-        If Config.Dwrp <> NoWarpWhileDragCheckBox.Checked Then
-            Config.Dwrp = NoWarpWhileDragCheckBox.Checked
+        If Config.WarpOnDrag <> NoWarpWhileDragCheckBox.Checked Then
+            Config.WarpOnDrag = NoWarpWhileDragCheckBox.Checked
             b = True
         End If
         If Config.Actv <> ActiveWindowCheckBox.Checked Then
@@ -229,31 +229,31 @@ Public Class CursorNaviSettingsForm
                 SetActHotky()
             End If
         End If
-        If Config.CN <> CursorHomeCheckBox.Checked Then
-            Config.CN = CursorHomeCheckBox.Checked
+        If Config.HotkeyEnabled <> CursorHomeCheckBox.Checked Then
+            Config.HotkeyEnabled = CursorHomeCheckBox.Checked
             b = True
-            If Config.CN Then
+            If Config.HotkeyEnabled Then
                 SetHotky()
             Else
                 UnregisterCursorHotkey()
             End If
         End If
-        If Config.strt <> StartMenuCheckBox.Checked Then
-            Config.strt = StartMenuCheckBox.Checked
+        If Config.MoveToStartMenu <> StartMenuCheckBox.Checked Then
+            Config.MoveToStartMenu = StartMenuCheckBox.Checked
             b = True
         End If
-        If Config.kys <> ky(CursorHomeKeyCombo.SelectedIndex) Then
-            Config.kys = ky(CursorHomeKeyCombo.SelectedIndex)
+        If Config.Hotkey <> ky(CursorHomeKeyCombo.SelectedIndex) Then
+            Config.Hotkey = ky(CursorHomeKeyCombo.SelectedIndex)
             b = True
-            If Config.CN Then
+            If Config.HotkeyEnabled Then
                 UnregisterCursorHotkey()
                 SetHotky()
             End If
         End If
         ' Both boxes have already passed chk, which ran before SV.
         Dim pt As New Point(CInt(LeftPositionBox.Text), CInt(TopPositionBox.Text))
-        If Config.sp <> pt Then
-            Config.sp = pt
+        If Config.HomePosition <> pt Then
+            Config.HomePosition = pt
             b = True
         End If
 
