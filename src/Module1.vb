@@ -501,7 +501,7 @@ Public Class MsgFltr : Implements IMessageFilter
                 Dim ln As Integer = GetWindowTextLength(wdw)
                 ' Capacity 35 leaves room for the at most 31 characters copied with a count of 32,
                 ' plus "...".
-                Dim NvName As New System.Text.StringBuilder(0, 35)
+                Dim NvName As New System.Text.StringBuilder(35, 35)
                 GetWindowText(wdw, NvName, 32)
                 ' A window with an empty title or the one titled Program Manager counts as no
                 ' window and falls through to the home position.
