@@ -189,7 +189,6 @@ Partial Public Class ProgramTests
     Assert.Equal({"Q", "↓", "300", "200"}, {f.CursorHomeKeyCombo.Text, f.ActiveWindowKeyCombo.Text, f.LeftPositionBox.Text, f.TopPositionBox.Text})
     Assert.Equal(5, f.WintBr.Value)
 
-    Run(Sub() f.PSBtn.PerformClick())
     Dim client = f.RectangleToScreen(f.ClientRectangle), pick As New Point(client.Left + 100, client.Bottom - 20)
     Run(Sub() f.PSBtn.PerformClick())
     Run(Sub() Cursor.Position = pick)
