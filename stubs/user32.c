@@ -75,21 +75,27 @@ static int end(XErrorHandler old)
     return dpy != NULL && !x_failed;
 }
 
-/* The window's title in UTF-8 (_NET_WM_NAME, else WM_NAME); free it with XFree. */
-static char *title(Window w)
+/* The window's title in UTF-8 (_NET_WM_NAME, else WM_NAME), or NULL; free it with XFree. */
+static char *title(void *hwnd)
 {
     Atom type;
     int format;
     unsigned long count, rest;
     unsigned char *text = NULL;
     char *name = NULL;
-    XGetWindowProperty(dpy, w, XInternAtom(dpy, "_NET_WM_NAME", False), 0, 1024, False,
-                       XInternAtom(dpy, "UTF8_STRING", False), &type, &format, &count, &rest, &text);
-    if (text != NULL && format == 8)
-        return (char *)text;
-    if (text != NULL)
-        XFree(text);
-    XFetchName(dpy, w, &name);
+    XErrorHandler old = begin();
+    if (dpy != NULL) {
+        XGetWindowProperty(dpy, (Window)hwnd, XInternAtom(dpy, "_NET_WM_NAME", False), 0, 1024, False,
+                           XInternAtom(dpy, "UTF8_STRING", False), &type, &format, &count, &rest, &text);
+        if (text != NULL && format == 8)
+            name = (char *)text;
+        else {
+            if (text != NULL)
+                XFree(text);
+            XFetchName(dpy, (Window)hwnd, &name);
+        }
+    }
+    end(old);
     return name;
 }
 
@@ -138,15 +144,11 @@ int GetWindowRect(void *hwnd, RECT *rect)
  * terminating zero; returns the number of bytes copied. */
 int GetWindowText(void *hwnd, char *buffer, int max_count)
 {
-    char *text = NULL;
+    char *text;
     int n = 0;
-    XErrorHandler old;
     if (max_count <= 0)
         return 0;
-    old = begin();
-    if (dpy != NULL)
-        text = title((Window)hwnd);
-    end(old);
+    text = title(hwnd);
     if (text != NULL) {
         n = (int)strlen(text);
         if (n > max_count - 1) {
@@ -163,12 +165,8 @@ int GetWindowText(void *hwnd, char *buffer, int max_count)
 
 int GetWindowTextLength(void *hwnd)
 {
-    char *text = NULL;
+    char *text = title(hwnd);
     int n = 0;
-    XErrorHandler old = begin();
-    if (dpy != NULL)
-        text = title((Window)hwnd);
-    end(old);
     if (text != NULL) {
         n = (int)strlen(text);
         XFree(text);
