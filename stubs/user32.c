@@ -87,7 +87,7 @@ static char *title(void *hwnd)
     if (dpy != NULL) {
         XGetWindowProperty(dpy, (Window)hwnd, XInternAtom(dpy, "_NET_WM_NAME", False), 0, 1024, False,
                            XInternAtom(dpy, "UTF8_STRING", False), &type, &format, &count, &rest, &text);
-        if (text != NULL && format == 8)
+        if (text != NULL && type == XInternAtom(dpy, "UTF8_STRING", False) && format == 8)
             name = (char *)text;
         else {
             if (text != NULL)
@@ -99,22 +99,35 @@ static char *title(void *hwnd)
     return name;
 }
 
-/* The top-level window (a child of the root) that holds the keyboard focus, or 0. */
+/* The application's window: the root's _NET_ACTIVE_WINDOW where a window manager sets it (EWMH),
+ * else the top-level window (a child of the root) that holds the keyboard focus; or 0. */
 void *GetForegroundWindow(void)
 {
-    Window focus, root = None, parent, *children;
+    Window focus = None, root = None, parent, *children;
+    Atom type;
+    int format, revert;
+    unsigned long count, rest;
+    unsigned char *active = NULL;
     unsigned int n;
-    int revert;
     XErrorHandler old = begin();
     if (dpy != NULL) {
-        XGetInputFocus(dpy, &focus, &revert);
-        while (focus != None && focus != PointerRoot &&
-               XQueryTree(dpy, focus, &root, &parent, &children, &n)) {
-            if (children != NULL)
-                XFree(children);
-            if (parent == root || focus == root)
-                break;
-            focus = parent;
+        XGetWindowProperty(dpy, DefaultRootWindow(dpy), XInternAtom(dpy, "_NET_ACTIVE_WINDOW", False), 0, 1,
+                           False, XA_WINDOW, &type, &format, &count, &rest, &active);
+        if (active != NULL) {
+            if (type == XA_WINDOW && format == 32 && count == 1)
+                focus = *(Window *)active;
+            XFree(active);
+        }
+        if (focus == None) {
+            XGetInputFocus(dpy, &focus, &revert);
+            while (focus != None && focus != PointerRoot &&
+                   XQueryTree(dpy, focus, &root, &parent, &children, &n)) {
+                if (children != NULL)
+                    XFree(children);
+                if (parent == root || focus == root)
+                    break;
+                focus = parent;
+            }
         }
     }
     if (!end(old) || focus == None || focus == PointerRoot || focus == root)
