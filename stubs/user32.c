@@ -85,9 +85,10 @@ static char *title(void *hwnd)
     char *name = NULL;
     XErrorHandler old = begin();
     if (dpy != NULL) {
+        Atom utf8 = XInternAtom(dpy, "UTF8_STRING", False);
         XGetWindowProperty(dpy, (Window)hwnd, XInternAtom(dpy, "_NET_WM_NAME", False), 0, 1024, False,
-                           XInternAtom(dpy, "UTF8_STRING", False), &type, &format, &count, &rest, &text);
-        if (text != NULL && type == XInternAtom(dpy, "UTF8_STRING", False) && format == 8)
+                           utf8, &type, &format, &count, &rest, &text);
+        if (text != NULL && type == utf8 && format == 8)
             name = (char *)text;
         else {
             if (text != NULL)
