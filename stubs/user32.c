@@ -100,26 +100,36 @@ static char *title(void *hwnd)
     return name;
 }
 
-/* The application's window: the root's _NET_ACTIVE_WINDOW where a window manager sets it (EWMH),
- * else the top-level window (a child of the root) that holds the keyboard focus; or 0. */
+/* The window that the root's property of this name holds (EWMH), or None; call it inside begin(). */
+static Window root_window(const char *name)
+{
+    Atom type;
+    int format;
+    unsigned long count, rest;
+    unsigned char *value = NULL;
+    Window w = None;
+    XGetWindowProperty(dpy, DefaultRootWindow(dpy), XInternAtom(dpy, name, False), 0, 1, False, XA_WINDOW,
+                       &type, &format, &count, &rest, &value);
+    if (value != NULL) {
+        if (type == XA_WINDOW && format == 32 && count == 1)
+            w = *(Window *)value;
+        XFree(value);
+    }
+    return w;
+}
+
+/* The application's window: where a window manager runs (the root has _NET_SUPPORTING_WM_CHECK),
+ * the root's _NET_ACTIVE_WINDOW; without one, the top-level window (a child of the root) that holds
+ * the keyboard focus; or 0. */
 void *GetForegroundWindow(void)
 {
     Window focus = None, root = None, parent, *children;
-    Atom type;
-    int format, revert;
-    unsigned long count, rest;
-    unsigned char *active = NULL;
+    int revert;
     unsigned int n;
     XErrorHandler old = begin();
     if (dpy != NULL) {
-        XGetWindowProperty(dpy, DefaultRootWindow(dpy), XInternAtom(dpy, "_NET_ACTIVE_WINDOW", False), 0, 1,
-                           False, XA_WINDOW, &type, &format, &count, &rest, &active);
-        if (active != NULL) {
-            if (type == XA_WINDOW && format == 32 && count == 1)
-                focus = *(Window *)active;
-            XFree(active);
-        }
-        if (focus == None) {
+        focus = root_window("_NET_ACTIVE_WINDOW");
+        if (focus == None && root_window("_NET_SUPPORTING_WM_CHECK") == None) {
             XGetInputFocus(dpy, &focus, &revert);
             while (focus != None && focus != PointerRoot &&
                    XQueryTree(dpy, focus, &root, &parent, &children, &n)) {
