@@ -153,14 +153,14 @@ Public Class CursorNaviSettingsForm
 
     Private Function chk() As Boolean
         Dim e As String = ""
-        Dim nx, ny As Integer
+        Dim nx, ny As Double
 
         ' All errors are collected, so the user sees every problem in one message box.
         If IsNumeric(LeftPositionBox.Text) = False Then
             e &= " 左からの位置は " & xs & " ～ " & xe & "の間の値を入力してください。" & vbCrLf
         Else
-            ' CInt rounds rather than truncates, so "12.5" becomes 12.
-            nx = CInt(LeftPositionBox.Text)
+            ' Rounded to even as CInt in SV rounds, so "12.5" becomes 12; a Double holds a number too long for Integer.
+            nx = Math.Round(CDbl(LeftPositionBox.Text))
             If xs > nx Then e &= " 左からの位置は " & xs & " ～ " & xe & "の間の値を入力してください。" & vbCrLf
             If xe < nx Then e &= " 左からの位置は " & xs & " ～ " & xe & "の間の値を入力してください。" & vbCrLf
         End If
@@ -168,7 +168,7 @@ Public Class CursorNaviSettingsForm
         If IsNumeric(TopPositionBox.Text) = False Then
             e &= " 上からの位置は " & ys & " ～ " & ye & "の間の値を入力してください。" & vbCrLf
         Else
-            ny = CInt(TopPositionBox.Text)
+            ny = Math.Round(CDbl(TopPositionBox.Text))
             If ys > ny Then e &= " 上からの位置は " & ys & " ～ " & ye & "の間の値を入力してください。" & vbCrLf
             If ye < ny Then e &= " 上からの位置は " & ys & " ～ " & ye & "の間の値を入力してください。" & vbCrLf
         End If
