@@ -88,9 +88,9 @@ Module Module1
   End Sub
   Friend Sub LoadConfig()
     Dim xs As New XmlSerializer(GetType(AppCnf))
-    Dim fs As New FileStream(Acfil, FileMode.Open)
-    Config = CType(xs.Deserialize(fs), AppCnf)
-    fs.Close()
+    Using fs As New FileStream(Acfil, FileMode.Open)
+      Config = CType(xs.Deserialize(fs), AppCnf)
+    End Using
   End Sub
   Friend Sub SaveConfig()
     Try
