@@ -305,8 +305,10 @@ Module Module1
   End Sub
 
   Public Sub BuildWarpTargets()
-    xlst = New List(Of VerticalEdge)
-    ylst = New List(Of HorizontalEdge)
+    ' The lists are built in locals and published whole at the end, so a tick on the timer's
+    ' thread never walks a list that is still being filled or trimmed.
+    Dim xlst As New List(Of VerticalEdge)
+    Dim ylst As New List(Of HorizontalEdge)
     Dim X As New List(Of VerticalEdge), Y As New List(Of HorizontalEdge)
     For Each s As Screen In Screen.AllScreens
       With s.Bounds
@@ -404,6 +406,7 @@ Module Module1
     Else
       xlst.Clear()
     End If
+    Module1.xlst = xlst : Module1.ylst = ylst
   End Sub
 
   ''' <summary>
