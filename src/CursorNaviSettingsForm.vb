@@ -48,8 +48,8 @@ Public Class CursorNaviSettingsForm
 
     Private Sub MK()
         AutoStartCheckBox.Checked = Config.Boot
-        NoWarpWhileAltCheckBox.Checked = Config.WarpOnAlt
-        NoWarpWhileDragCheckBox.Checked = Config.WarpOnDrag
+        NoWarpWhileAltCheckBox.Checked = Config.NoWarpWhileAlt
+        NoWarpWhileDragCheckBox.Checked = Config.NoWarpWhileDrag
         CursorHomeCheckBox.Checked = Config.HotkeyEnabled
         SetWintbr()
         ActiveWindowCheckBox.Checked = Config.Actv
@@ -203,13 +203,13 @@ Public Class CursorNaviSettingsForm
             b = True
         End If
 
-        If Config.WarpOnAlt <> NoWarpWhileAltCheckBox.Checked Then
-            Config.WarpOnAlt = NoWarpWhileAltCheckBox.Checked
+        If Config.NoWarpWhileAlt <> NoWarpWhileAltCheckBox.Checked Then
+            Config.NoWarpWhileAlt = NoWarpWhileAltCheckBox.Checked
             b = True
         End If
 
-        If Config.WarpOnDrag <> NoWarpWhileDragCheckBox.Checked Then
-            Config.WarpOnDrag = NoWarpWhileDragCheckBox.Checked
+        If Config.NoWarpWhileDrag <> NoWarpWhileDragCheckBox.Checked Then
+            Config.NoWarpWhileDrag = NoWarpWhileDragCheckBox.Checked
             b = True
         End If
         If Config.Actv <> ActiveWindowCheckBox.Checked Then

@@ -289,9 +289,9 @@ Module Module1
   ''' fires; the first edge that hits ends the tick, so there is at most one warp per tick.
   ''' </summary>
   Private Sub tmr_tick(ByVal s As Object, ByVal e As ElapsedEventArgs)
-    If Config.WarpOnDrag AndAlso Control.MouseButtons = MouseButtons.Left Then Exit Sub
+    If Config.NoWarpWhileDrag AndAlso Control.MouseButtons = MouseButtons.Left Then Exit Sub
     ' ModifierKeys must equal Alt alone; Alt held with Shift or Ctrl does not hold the warp back.
-    If Config.WarpOnAlt AndAlso Control.ModifierKeys = Keys.Alt Then Exit Sub
+    If Config.NoWarpWhileAlt AndAlso Control.ModifierKeys = Keys.Alt Then Exit Sub
     Dim p As Point
     p = System.Windows.Forms.Cursor.Position
 
@@ -550,8 +550,8 @@ Public Class AppCnf
   <Xml.Serialization.XmlElement("スタートメニューへ移動")> Public MoveToStartMenu As Boolean = True
   <Xml.Serialization.XmlElement("ショートカットキー")> Public Hotkey As System.Windows.Forms.Keys = System.Windows.Forms.Keys.Z 'MOD_ALTと
   <Xml.Serialization.XmlElement("カーソルワープ")> Public warp As Boolean = True
-  <Xml.Serialization.XmlElement("ドラッグワープ")> Public WarpOnDrag As Boolean
-  <Xml.Serialization.XmlElement("ALTワープ")> Public WarpOnAlt As Boolean
+  <Xml.Serialization.XmlElement("ドラッグワープ")> Public NoWarpWhileDrag As Boolean
+  <Xml.Serialization.XmlElement("ALTワープ")> Public NoWarpWhileAlt As Boolean
   <Xml.Serialization.XmlElement("上")> Public Top As Boolean = True
   <Xml.Serialization.XmlElement("下")> Public Bottom As Boolean = True
   <Xml.Serialization.XmlElement("右")> Public Right As Boolean = True

@@ -36,7 +36,7 @@ Partial Public Class ProgramTests
   <Fact> Public Sub Job02_HoldsWhileDraggingOrAltAlone()
     Screens(Full, Full)
     BuildWarpTargets()
-    Config.WarpOnAlt = True : Config.WarpOnDrag = True
+    Config.NoWarpWhileAlt = True : Config.NoWarpWhileDrag = True
     Dim f = Focused("hold")
     Try
       Press(AltKey, True)
@@ -44,18 +44,18 @@ Partial Public Class ProgramTests
       Press(ShiftKey, True)
       Assert.Equal(New Point(1918, 500), Warp(0, 500))
       Press(ShiftKey, False)
-      Config.WarpOnAlt = False
+      Config.NoWarpWhileAlt = False
       Assert.Equal(New Point(1918, 500), Warp(0, 500))
       Press(AltKey, False)
 
       Run(Sub() Cursor.Position = New Point(300, 300))
       Press(0, True)
       Assert.Equal(New Point(0, 500), Warp(0, 500))
-      Config.WarpOnDrag = False
+      Config.NoWarpWhileDrag = False
       Assert.Equal(New Point(1918, 500), Warp(0, 500))
     Finally
       Press(0, False) : Press(AltKey, False) : Press(ShiftKey, False)
-      Config.WarpOnAlt = False : Config.WarpOnDrag = False
+      Config.NoWarpWhileAlt = False : Config.NoWarpWhileDrag = False
       Run(Sub() f.Close())
     End Try
   End Sub
@@ -180,7 +180,7 @@ Partial Public Class ProgramTests
   End Sub
 
   <Fact> Public Sub Job08_SettingsWindowShowsSavedSettingsAndPicksAPoint()
-    Config.WarpOnAlt = True : Config.HotkeyEnabled = True : Config.MoveToStartMenu = False
+    Config.NoWarpWhileAlt = True : Config.HotkeyEnabled = True : Config.MoveToStartMenu = False
     Config.Hotkey = Keys.Q : Config.AWkys = Keys.Down : Config.HomePosition = New Point(300, 200) : Config.Wint = 80
     Dim f = OpenSettings()
     Assert.Equal("Ver 1.0.0.1", f.VersionLabel.Text)
@@ -194,7 +194,7 @@ Partial Public Class ProgramTests
     Run(Sub() Cursor.Position = pick)
     Press(0, True) : Press(0, False)
     Assert.Equal({pick.X.ToString, pick.Y.ToString}, {f.LeftPositionBox.Text, f.TopPositionBox.Text})
-    Config.Wint = WarpInterval : Config.WarpOnAlt = False : Config.HotkeyEnabled = False : Config.Hotkey = Keys.Z : Config.AWkys = Keys.A
+    Config.Wint = WarpInterval : Config.NoWarpWhileAlt = False : Config.HotkeyEnabled = False : Config.Hotkey = Keys.Z : Config.AWkys = Keys.A
     Run(Sub() f.Close())
   End Sub
 
