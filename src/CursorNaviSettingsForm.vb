@@ -216,24 +216,24 @@ Public Class CursorNaviSettingsForm
             Config.Actv = ActiveWindowCheckBox.Checked
             b = True
             If Config.Actv Then
-                SetActHotky()
+                RegisterActiveWindowHotkey()
             Else
-                RmvActHotky()
+                UnregisterActiveWindowHotkey()
             End If
         End If
         If Config.AWkys <> ky(ActiveWindowKeyCombo.SelectedIndex) Then
             Config.AWkys = ky(ActiveWindowKeyCombo.SelectedIndex)
             b = True
             If Config.Actv Then
-                RmvActHotky()
-                SetActHotky()
+                UnregisterActiveWindowHotkey()
+                RegisterActiveWindowHotkey()
             End If
         End If
         If Config.HotkeyEnabled <> CursorHomeCheckBox.Checked Then
             Config.HotkeyEnabled = CursorHomeCheckBox.Checked
             b = True
             If Config.HotkeyEnabled Then
-                SetHotky()
+                RegisterCursorHotkey()
             Else
                 UnregisterCursorHotkey()
             End If
@@ -247,7 +247,7 @@ Public Class CursorNaviSettingsForm
             b = True
             If Config.HotkeyEnabled Then
                 UnregisterCursorHotkey()
-                SetHotky()
+                RegisterCursorHotkey()
             End If
         End If
         ' Both boxes have already passed chk, which ran before SV.

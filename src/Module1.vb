@@ -15,7 +15,7 @@ Module Module1
 
   Friend Const MOD_ALT As Integer = &H1
 
-  Friend hotkyID As Short, ActiveWindowHotkeyId As Short
+  Friend CursorHotkeyId As Short, ActiveWindowHotkeyId As Short
 
   Dim xlst As List(Of VerticalEdge)
   Dim ylst As List(Of HorizontalEdge)
@@ -76,14 +76,14 @@ Module Module1
 
     WarpInterval = Config.Wint
 
-    HotkyMK()
+    RegisterHotkeys()
     ntfyMK()
     MSgF = New MsgFltr
     Application.AddMessageFilter(MSgF)
     Application.Run()
 
     UnregisterCursorHotkey()
-    RmvActHotky()
+    UnregisterActiveWindowHotkey()
     hout.ReleaseMutex()
   End Sub
   Friend Sub LoadConfig()
@@ -103,11 +103,11 @@ Module Module1
     End Try
   End Sub
 
-  Private Sub HotkyMK()
-    SetHotky()
-    SetActHotky()
+  Private Sub RegisterHotkeys()
+    RegisterCursorHotkey()
+    RegisterActiveWindowHotkey()
   End Sub
-  Friend Sub SetActHotky()
+  Friend Sub RegisterActiveWindowHotkey()
     If Config.Actv Then
       ' The atom string includes the executable path and differs from the other hotkey's string,
       ' so the two ids differ.
@@ -116,20 +116,20 @@ Module Module1
       RegisterHotKey(Handle, ActiveWindowHotkeyId, MOD_ALT, Config.AWkys)
     End If
   End Sub
-  Friend Sub RmvActHotky()
+  Friend Sub UnregisterActiveWindowHotkey()
     UnregisterHotKey(Handle, ActiveWindowHotkeyId)
     GlobalDeleteAtom(ActiveWindowHotkeyId)
   End Sub
-  Friend Sub SetHotky()
+  Friend Sub RegisterCursorHotkey()
     If Config.HotkeyEnabled Then
       Dim cgid As String = "GlobalHotKey EvlaRen " & Application.ExecutablePath
-      hotkyID = GlobalAddAtom(cgid)
-      RegisterHotKey(Handle, hotkyID, MOD_ALT, Config.Hotkey)
+      CursorHotkeyId = GlobalAddAtom(cgid)
+      RegisterHotKey(Handle, CursorHotkeyId, MOD_ALT, Config.Hotkey)
     End If
   End Sub
   Friend Sub UnregisterCursorHotkey()
-    UnregisterHotKey(Handle, hotkyID)
-    GlobalDeleteAtom(hotkyID)
+    UnregisterHotKey(Handle, CursorHotkeyId)
+    GlobalDeleteAtom(CursorHotkeyId)
   End Sub
 
   Private Sub ntfyMK()
@@ -487,7 +487,7 @@ Public Class MsgFltr : Implements IMessageFilter
     Select Case m.Msg
       Case WM_HOTKEY
         Select Case m.WParam.ToInt32
-          Case hotkyID
+          Case CursorHotkeyId
             Cursor.Position = Config.HomePosition
             If Config.MoveToStartMenu Then
               ntfy.ShowBalloonTip(100, "CurNavi 移動", _

@@ -127,13 +127,13 @@ Partial Public Class ProgramTests
 
   <Fact> Public Sub Job05_HomeHotkeyMovesCursorHome()
     Config.MoveToStartMenu = False : Config.HomePosition = New Point(300, 200)
-    Run(Sub() Assert.True(New MsgFltr().PreFilterMessage(Hotkey(hotkyID))))
+    Run(Sub() Assert.True(New MsgFltr().PreFilterMessage(Hotkey(CursorHotkeyId))))
     Assert.Equal(New Point(300, 200), Cursor.Position)
     Assert.Equal("カーソルを指定ポイント( 300 . 200 )に移動しました。", Balloon())
   End Sub
 
   <Fact> Public Sub Job06_ActiveWindowHotkeyCentresOnForegroundWindow()
-    Config.Actv = True : SetActHotky()
+    Config.Actv = True : RegisterActiveWindowHotkey()
     Config.MoveToStartMenu = False : Config.HomePosition = New Point(300, 200)
     Dim f = Focused(New String("w"c, 40))
     Run(Sub() Assert.True(New MsgFltr().PreFilterMessage(Hotkey(ActiveWindowHotkeyId))))
@@ -149,7 +149,7 @@ Partial Public Class ProgramTests
       Assert.Equal(New Point(300, 200), Cursor.Position)
       Assert.StartsWith("カーソルを指定ポイント", Balloon())
     Next
-    Config.Actv = False : RmvActHotky()
+    Config.Actv = False : UnregisterActiveWindowHotkey()
   End Sub
 
   <Fact> Public Sub Job07_DisplayChangeRecomputesHomeAndEdges()
