@@ -148,8 +148,8 @@ Module Module1
       .CheckState = CheckState.Unchecked
       .ShowShortcutKeys = False
       ' The handler is attached before Checked is set from config, so a saved "on" state fires
-      ' wm_Click here and starts the timer.
-      AddHandler .CheckedChanged, AddressOf wm_Click
+      ' wm_CheckedChanged here and starts the timer.
+      AddHandler .CheckedChanged, AddressOf wm_CheckedChanged
       .Checked = Config.warp
 
       .DropDownItems.AddRange(New ToolStripMenuItem() {wtm, wbm, wlm, wrm})
@@ -236,7 +236,7 @@ Module Module1
     Dim CNFo As New CursorNaviSettingsForm
     CNFo.Show()
   End Sub
-  Private Sub wm_Click(ByVal s As Object, ByVal e As EventArgs)
+  Private Sub wm_CheckedChanged(ByVal s As Object, ByVal e As EventArgs)
     If wm.Checked Then
       ' Targets are built only with the first timer; later rebuilds come from TBLR_CChanged and
       ' WM_DISPLAYCHANGE. WarpInterval is applied only when the timer is created.
