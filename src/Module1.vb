@@ -296,10 +296,10 @@ Module Module1
     p = System.Windows.Forms.Cursor.Position
 
     For Each xpt As VerticalEdge In xlst
-      If xpt.SP(p) Then Exit Sub
+      If xpt.WarpFrom(p) Then Exit Sub
     Next
     For Each ypt As HorizontalEdge In ylst
-      If ypt.SP(p) Then Exit Sub
+      If ypt.WarpFrom(p) Then Exit Sub
     Next
 
   End Sub
@@ -326,7 +326,7 @@ Module Module1
     For Each xpa As VerticalEdge In X
       For Each xb As VerticalEdge In X
         If xb.Equals(xpa) Then
-        ElseIf xpa.Mach(xb) Then
+        ElseIf xpa.Overlaps(xb) Then
           xpa.target(xb)
         End If
       Next
@@ -336,7 +336,7 @@ Module Module1
     For Each xpa As VerticalEdge In X
       For Each xb As VerticalEdge In X
         If xb.Equals(xpa) Then
-        ElseIf xpa.Mach(xb) AndAlso xpa.TarMach(xb) Then
+        ElseIf xpa.Overlaps(xb) AndAlso xpa.IsTargetOf(xb) Then
           xlst.Add(xpa) : Exit For
         End If
       Next
@@ -344,7 +344,7 @@ Module Module1
     For Each ypa As HorizontalEdge In Y
       For Each yb As HorizontalEdge In Y
         If yb.Equals(ypa) Then
-        ElseIf ypa.Mach(yb) Then
+        ElseIf ypa.Overlaps(yb) Then
           ypa.target(yb)
         End If
       Next
@@ -352,7 +352,7 @@ Module Module1
     For Each ypa As HorizontalEdge In Y
       For Each yb As HorizontalEdge In Y
         If yb.Equals(ypa) Then
-        ElseIf ypa.Mach(yb) AndAlso ypa.TarMach(yb) Then
+        ElseIf ypa.Overlaps(yb) AndAlso ypa.IsTargetOf(yb) Then
           ylst.Add(ypa) : Exit For
         End If
       Next
@@ -464,7 +464,7 @@ Public Class MsgFltr : Implements IMessageFilter
   <StructLayout(LayoutKind.Sequential)> _
   Private Structure RECT
     Public left As Int32, top As Int32, right As Int32, bottom As Int32
-    Public Function nPoint() As Point
+    Public Function Center() As Point
       ' Centre of the rectangle: (100,0)-(500,300) gives (300,150).
       Return New Point(left + ((right - left) / 2), top + ((bottom - top) / 2))
     End Function
@@ -510,7 +510,7 @@ Public Class MsgFltr : Implements IMessageFilter
                 ' window and falls through to the home position.
                 If Not NvName.ToString = "" AndAlso Not NvName.ToString = "Program Manager" Then
                   If ln > 32 Then NvName.Append("...")
-                  Cursor.Position = wdr.nPoint
+                  Cursor.Position = wdr.Center
                   ntfy.ShowBalloonTip(100, "CurNavi移動", "カーソルをウィンドウ「" & NvName.ToString & _
                                             "」の中心付近に移動しました。", ToolTipIcon.Info)
                   Return True
@@ -570,7 +570,7 @@ Class VerticalEdge : Implements IComparable
   ''' Indexer with a side effect: a point on this edge moves the pointer to the same row on the
   ''' target column and returns True.
   ''' </summary>
-  Default Public ReadOnly Property SP(ByVal pt As Point) As Boolean
+  Default Public ReadOnly Property WarpFrom(ByVal pt As Point) As Boolean
     Get
       If p = pt.X AndAlso ys <= pt.Y AndAlso pt.Y <= ye Then
         Dim np As New Point(tar, pt.Y)
@@ -587,16 +587,16 @@ Class VerticalEdge : Implements IComparable
 
   ''' <summary>
   ''' True when both ranges share a start or an end, or either end of the other range lies strictly
-  ''' inside this one; rows 0–1079 and 200–1279 match. Not symmetric: a range that fully contains
-  ''' this one only matches when tested from its own side.
+  ''' inside this one; rows 0–1079 and 200–1279 overlap. Not symmetric: a range that fully contains
+  ''' this one only overlaps when tested from its own side.
   ''' </summary>
-  Public Function Mach(ByRef px As VerticalEdge) As Boolean
+  Public Function Overlaps(ByRef px As VerticalEdge) As Boolean
     With True
       If .Equals(ys = px.ys) OrElse .Equals(ye = px.ye) OrElse .Equals(ys < px.ys And px.ys < ye) OrElse _
               .Equals(ys < px.ye And px.ye < ye) Then Return True Else Return False
     End With
   End Function
-  Public Function TarMach(ByRef px As VerticalEdge) As Boolean
+  Public Function IsTargetOf(ByRef px As VerticalEdge) As Boolean
     Return p = px.tar
   End Function
   Public Sub target(ByRef px As VerticalEdge)
@@ -623,7 +623,7 @@ Class HorizontalEdge : Implements IComparable
 
   Dim p As Integer, tar As Integer, xs As Integer, xe As Integer
 
-  Default Public ReadOnly Property SP(ByVal pt As Point) As Boolean
+  Default Public ReadOnly Property WarpFrom(ByVal pt As Point) As Boolean
     Get
       If p = pt.Y AndAlso xs <= pt.X AndAlso pt.X <= xe Then
         Dim np As New Point(pt.X, tar)
@@ -637,13 +637,13 @@ Class HorizontalEdge : Implements IComparable
   Public Sub New(ByVal py As Integer, ByVal pxs As Integer, ByVal pxe As Integer)
     p = py : xs = pxs : xe = pxe
   End Sub
-  Public Function Mach(ByRef py As HorizontalEdge) As Boolean
+  Public Function Overlaps(ByRef py As HorizontalEdge) As Boolean
     With True
       If .Equals(xs = py.xs) OrElse .Equals(xe = py.xe) OrElse .Equals(xs < py.xs And py.xs < xe) OrElse _
               .Equals(xs < py.xe And py.xe < xe) Then Return True Else Return False
     End With
   End Function
-  Public Function TarMach(ByRef py As HorizontalEdge) As Boolean
+  Public Function IsTargetOf(ByRef py As HorizontalEdge) As Boolean
     Return p = py.tar
   End Function
   Public Sub target(ByRef py As HorizontalEdge)

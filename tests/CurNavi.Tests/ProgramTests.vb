@@ -25,12 +25,12 @@ Partial Public Class ProgramTests
     Assert.Equal(New Point(right - 2, 500), Cursor.Position)
   End Sub
 
-  <Fact> Public Sub Job02_EdgeMatchIsNotSymmetric()
+  <Fact> Public Sub Job02_EdgeOverlapIsNotSymmetric()
     Dim inner As New VerticalEdge(0, 100, 500), outer As New VerticalEdge(10, 0, 1079)
-    Assert.False(inner.Mach(outer))
-    Assert.True(outer.Mach(inner))
-    Assert.True(New HorizontalEdge(0, 0, 1079).Mach(New HorizontalEdge(10, 200, 1279)))
-    Assert.False(New HorizontalEdge(0, 100, 500).Mach(New HorizontalEdge(10, 0, 1079)))
+    Assert.False(inner.Overlaps(outer))
+    Assert.True(outer.Overlaps(inner))
+    Assert.True(New HorizontalEdge(0, 0, 1079).Overlaps(New HorizontalEdge(10, 200, 1279)))
+    Assert.False(New HorizontalEdge(0, 100, 500).Overlaps(New HorizontalEdge(10, 0, 1079)))
   End Sub
 
   <Fact> Public Sub Job02_HoldsWhileDraggingOrAltAlone()
