@@ -220,8 +220,8 @@ Module Module1
           Exit Sub
         End If
       End If
-      If Config.HotkeyEnabled Then CMst &= "(alt+" & (Config.Hotkey).ToString & ")" Else CMst &= "off"
-      If Config.Actv Then AWst &= "(alt+" & (Config.AWkys).ToString & ")" Else AWst &= "off"
+      If Config.HotkeyEnabled Then CMst &= "(alt+" & Config.Hotkey.ToString & ")" Else CMst &= "off"
+      If Config.Actv Then AWst &= "(alt+" & Config.AWkys.ToString & ")" Else AWst &= "off"
       CNst &= WPst & vbCrLf & CMst & vbCrLf & AWst
       ' NotifyIcon.Text allows at most 63 characters and throws when longer; 60 plus "..." stays
       ' at 63.
@@ -230,7 +230,7 @@ Module Module1
   End Sub
 
   Private Sub Ntfy_DoubleClick(ByVal s As Object, ByVal e As EventArgs)
-    wm.Checked = Not (wm.Checked)
+    wm.Checked = Not wm.Checked
   End Sub
   Private Sub cnfm_Click(ByVal sender As Object, ByVal e As EventArgs)
     Dim CNFo As New CursorNaviSettingsForm
@@ -312,9 +312,9 @@ Module Module1
     Dim X As New List(Of VerticalEdge), Y As New List(Of HorizontalEdge)
     For Each s As Screen In Screen.AllScreens
       With s.Bounds
-        X.Add(New VerticalEdge(.X, .Y, (.Y + .Height - 1)))
+        X.Add(New VerticalEdge(.X, .Y, .Y + .Height - 1))
         X.Add(New VerticalEdge(.X + .Width - 1, .Y, .Y + .Height - 1))
-        Y.Add(New HorizontalEdge(.Y, .X, (.X + .Width - 1)))
+        Y.Add(New HorizontalEdge(.Y, .X, .X + .Width - 1))
         Y.Add(New HorizontalEdge(.Y + .Height - 1, .X, .X + .Width - 1))
       End With
     Next
@@ -573,8 +573,7 @@ Class VerticalEdge : Implements IComparable
   Default Public ReadOnly Property WarpFrom(ByVal pt As Point) As Boolean
     Get
       If p = pt.X AndAlso ys <= pt.Y AndAlso pt.Y <= ye Then
-        Dim np As New Point(tar, pt.Y)
-        Cursor.Position = np
+        Cursor.Position = New Point(tar, pt.Y)
         Return True
       End If
       Return False
@@ -591,10 +590,8 @@ Class VerticalEdge : Implements IComparable
   ''' this one only overlaps when tested from its own side.
   ''' </summary>
   Public Function Overlaps(ByRef px As VerticalEdge) As Boolean
-    With True
-      If .Equals(ys = px.ys) OrElse .Equals(ye = px.ye) OrElse .Equals(ys < px.ys And px.ys < ye) OrElse _
-              .Equals(ys < px.ye And px.ye < ye) Then Return True Else Return False
-    End With
+    Return ys = px.ys OrElse ye = px.ye OrElse (ys < px.ys And px.ys < ye) OrElse _
+           (ys < px.ye And px.ye < ye)
   End Function
   Public Function IsTargetOf(ByRef px As VerticalEdge) As Boolean
     Return p = px.tar
@@ -626,8 +623,7 @@ Class HorizontalEdge : Implements IComparable
   Default Public ReadOnly Property WarpFrom(ByVal pt As Point) As Boolean
     Get
       If p = pt.Y AndAlso xs <= pt.X AndAlso pt.X <= xe Then
-        Dim np As New Point(pt.X, tar)
-        Cursor.Position = np
+        Cursor.Position = New Point(pt.X, tar)
         Return True
       End If
       Return False
@@ -638,10 +634,8 @@ Class HorizontalEdge : Implements IComparable
     p = py : xs = pxs : xe = pxe
   End Sub
   Public Function Overlaps(ByRef py As HorizontalEdge) As Boolean
-    With True
-      If .Equals(xs = py.xs) OrElse .Equals(xe = py.xe) OrElse .Equals(xs < py.xs And py.xs < xe) OrElse _
-              .Equals(xs < py.xe And py.xe < xe) Then Return True Else Return False
-    End With
+    Return xs = py.xs OrElse xe = py.xe OrElse (xs < py.xs And py.xs < xe) OrElse _
+           (xs < py.xe And py.xe < xe)
   End Function
   Public Function IsTargetOf(ByRef py As HorizontalEdge) As Boolean
     Return p = py.tar
