@@ -3,14 +3,13 @@ Public Class CursorNaviSettingsForm
     Private mdf As Boolean
     Private xs, xe, ys, ye As Integer
     ''' <summary>
-    ''' Each entry is the Windows virtual-key code for the combo item at the same index: '0'–'9' are
-    ''' 48–57, 'A'–'Z' are 65–90, and the arrows ↑→↓← are 38, 39, 40, 37. This array and both combo
-    ''' item lists must keep the same order.
+    ''' Each entry is the key for the combo item at the same index: the digits, the letters and the
+    ''' arrows ↑→↓←. This array and both combo item lists must keep the same order.
     ''' </summary>
-    Private ky As Byte() = {48, 49, 50, 51, 52, 53, 54, 55, 56, 57, 65, _
-                    66, 67, 68, 69, 70, 71, 72, 73, 74, 75, 76, _
-                    77, 78, 79, 80, 81, 82, 83, 84, 85, 86, 87, _
-                    88, 89, 90, 38, 39, 40, 37}
+    Private ky As Keys() = {Keys.D0, Keys.D1, Keys.D2, Keys.D3, Keys.D4, Keys.D5, Keys.D6, Keys.D7, Keys.D8, Keys.D9, Keys.A, _
+                    Keys.B, Keys.C, Keys.D, Keys.E, Keys.F, Keys.G, Keys.H, Keys.I, Keys.J, Keys.K, Keys.L, _
+                    Keys.M, Keys.N, Keys.O, Keys.P, Keys.Q, Keys.R, Keys.S, Keys.T, Keys.U, Keys.V, Keys.W, _
+                    Keys.X, Keys.Y, Keys.Z, Keys.Up, Keys.Right, Keys.Down, Keys.Left}
     Public Sub New()
         Dim s As Screen
         'この呼び出しは、Windows フォーム デザイナで必要です。
