@@ -45,7 +45,7 @@ Module Module1
     Dim MSgF As MsgFltr
     ' The named mutex keeps one instance; a second start exits before touching config or hotkeys.
     ' It is held until Application.Run returns.
-    Dim hout As New Threading.Mutex(True, "EvlaRen_CurNavi", createdNew)
+    Dim singleInstance As New Threading.Mutex(True, "EvlaRen_CurNavi", createdNew)
     If Not createdNew Then Exit Sub
     Application.VisualStyleState = System.Windows.Forms.VisualStyles.VisualStyleState.ClientAndNonClientAreasEnabled
     Application.EnableVisualStyles()
@@ -84,7 +84,7 @@ Module Module1
 
     UnregisterCursorHotkey()
     UnregisterActiveWindowHotkey()
-    hout.ReleaseMutex()
+    singleInstance.ReleaseMutex()
   End Sub
   Friend Sub LoadConfig()
     Dim xs As New XmlSerializer(GetType(AppCnf))
