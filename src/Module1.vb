@@ -42,7 +42,6 @@ Module Module1
   <STAThread()> _
   Public Sub Main()
     Dim createdNew As Boolean
-    Dim MSgF As MsgFltr
     ' The named mutex keeps one instance; a second start exits before touching config or hotkeys.
     ' It is held until Application.Run returns.
     Dim singleInstance As New Threading.Mutex(True, "EvlaRen_CurNavi", createdNew)
@@ -78,8 +77,7 @@ Module Module1
 
     RegisterHotkeys()
     ntfyMK()
-    MSgF = New MsgFltr
-    Application.AddMessageFilter(MSgF)
+    Application.AddMessageFilter(New MsgFltr)
     Application.Run()
 
     UnregisterCursorHotkey()
