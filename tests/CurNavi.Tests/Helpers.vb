@@ -9,10 +9,10 @@ Imports Xunit.Sdk
 ''' <summary>
 ''' The tests share one running program, started as a user starts it: Module1.Main runs on its own
 ''' thread, and the tests run their steps on that thread through a control made there. Message
-''' boxes are answered with Answer, and their texts kept in Messages. The job number in each test's
-''' name sets the order; the exit comes last.
+''' boxes are answered with Answer, and their texts kept in Messages. The tests run in the order they
+''' are written in; the exit comes last.
 ''' </summary>
-<TestCaseOrderer("CurNavi.ByName", "CurNavi.Tests")>
+<TestCaseOrderer("CurNavi.InWrittenOrder", "CurNavi.Tests")>
 Partial Public Class ProgramTests
   Shared ui As Control, main As Thread
   Shared Messages As New List(Of String), Answer As DialogResult = DialogResult.Yes
@@ -163,9 +163,9 @@ Partial Public Class ProgramTests
   End Function
 End Class
 
-''' <summary>Runs a class's tests in the order of their names.</summary>
-Public Class ByName : Implements ITestCaseOrderer
+''' <summary>Runs a class's tests in the order they are written in.</summary>
+Public Class InWrittenOrder : Implements ITestCaseOrderer
   Public Function OrderTestCases(Of T As ITestCase)(testCases As IEnumerable(Of T)) As IEnumerable(Of T) Implements ITestCaseOrderer.OrderTestCases
-    Return testCases.OrderBy(Function(c) c.TestMethod.Method.Name, StringComparer.Ordinal)
+    Return testCases.OrderBy(Function(c) DirectCast(c.TestMethod.Method, IReflectionMethodInfo).MethodInfo.MetadataToken)
   End Function
 End Class

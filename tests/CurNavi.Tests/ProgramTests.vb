@@ -5,7 +5,7 @@ Imports Microsoft.Win32
 
 Partial Public Class ProgramTests
 
-  <Fact> Public Sub Job01_StartWritesDefaultsRunKeyAndTray()
+  <Fact> Public Sub StartWritesDefaultsRunKeyAndTray()
     Assert.Equal({"true", "480", "Z", "A"}, {Saved("カーソルワープ"), Saved("ワープ感度"), Saved("ショートカットキー"), Saved("アクティブウィンドウキー")})
     Dim runKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run")
     Assert.Equal(Application.ExecutablePath, runKey.GetValue("CurNavi"))
@@ -15,7 +15,7 @@ Partial Public Class ProgramTests
     Assert.Contains("ワープ on", ntfy.Text)
   End Sub
 
-  <Fact> Public Sub Job02_CursorOnOuterEdgeWarps()
+  <Fact> Public Sub CursorOnOuterEdgeWarps()
     Dim right = Screen.PrimaryScreen.Bounds.Right
     Run(Sub() Cursor.Position = New Point(0, 500))
     For i = 1 To 40
@@ -25,7 +25,7 @@ Partial Public Class ProgramTests
     Assert.Equal(New Point(right - 2, 500), Cursor.Position)
   End Sub
 
-  <Fact> Public Sub Job02_EdgeOverlapIsNotSymmetric()
+  <Fact> Public Sub EdgeOverlapIsNotSymmetric()
     Dim inner As New VerticalEdge(0, 100, 500), outer As New VerticalEdge(10, 0, 1079)
     Assert.False(inner.Overlaps(outer))
     Assert.True(outer.Overlaps(inner))
@@ -33,7 +33,7 @@ Partial Public Class ProgramTests
     Assert.False(New HorizontalEdge(0, 100, 500).Overlaps(New HorizontalEdge(10, 0, 1079)))
   End Sub
 
-  <Fact> Public Sub Job02_HoldsWhileDraggingOrAltAlone()
+  <Fact> Public Sub HoldsWhileDraggingOrAltAlone()
     Screens(Full, Full)
     BuildWarpTargets()
     Config.NoWarpWhileAlt = True : Config.NoWarpWhileDrag = True
@@ -60,7 +60,7 @@ Partial Public Class ProgramTests
     End Try
   End Sub
 
-  <Fact> Public Sub Job02_TwoScreensSideBySideWarpOnlyAtOuterEdges()
+  <Fact> Public Sub TwoScreensSideBySideWarpOnlyAtOuterEdges()
     Dim left As New Rectangle(0, 0, 960, 1080), right As New Rectangle(960, 0, 960, 1080)
     Screens(left, left, right, right)
     BuildWarpTargets()
@@ -71,7 +71,7 @@ Partial Public Class ProgramTests
     Assert.Equal(New Point(1500, 1078), Warp(1500, 0))
   End Sub
 
-  <Fact> Public Sub Job03_WarpToggleStopsTimerDisablesItemsAndSaves()
+  <Fact> Public Sub WarpToggleStopsTimerDisablesItemsAndSaves()
     Run(Sub() DoubleClickTray())
     Assert.False(Config.warp Or WarpTimer.Enabled Or Item(1, 0).Enabled)
     Assert.DoesNotContain("ワープ on", ntfy.Text)
@@ -82,7 +82,7 @@ Partial Public Class ProgramTests
     Assert.Equal("true", Saved("カーソルワープ"))
   End Sub
 
-  <Fact> Public Sub Job03_TooltipTellsEachIconStateInAtMost63Characters()
+  <Fact> Public Sub TooltipTellsEachIconStateInAtMost63Characters()
     Config.warp = False : Config.HotkeyEnabled = False : Config.Actv = False
     Run(AddressOf ntfySet)
     Assert.EndsWith("何にもしてません", ntfy.Text)
@@ -99,7 +99,7 @@ Partial Public Class ProgramTests
     Assert.Contains("ワープ on", ntfy.Text)
   End Sub
 
-  <Fact> Public Sub Job04_EdgeItemDropsThatEdge()
+  <Fact> Public Sub EdgeItemDropsThatEdge()
     Screens(Full, Full)
     Click(1, 0)
     Assert.False(Config.Top)
@@ -110,7 +110,7 @@ Partial Public Class ProgramTests
     Assert.Equal(New Point(500, 1078), Warp(500, 0))
   End Sub
 
-  <Fact> Public Sub Job04_EachFlagDropsOnlyItsEdgesOnEveryScreen()
+  <Fact> Public Sub EachFlagDropsOnlyItsEdgesOnEveryScreen()
     Dim left As New Rectangle(0, 0, 960, 1080), right As New Rectangle(960, 0, 960, 1080)
     Screens(left, left, right, right)
     Dim probes = {New Point(480, 0), New Point(1440, 0), New Point(480, 1079), New Point(1440, 1079), New Point(0, 500), New Point(1919, 500)}
@@ -125,14 +125,14 @@ Partial Public Class ProgramTests
     Config.Right = True
   End Sub
 
-  <Fact> Public Sub Job05_HomeHotkeyMovesCursorHome()
+  <Fact> Public Sub HomeHotkeyMovesCursorHome()
     Config.MoveToStartMenu = False : Config.HomePosition = New Point(300, 200)
     Run(Sub() Assert.True(New MsgFltr().PreFilterMessage(Hotkey(CursorHotkeyId))))
     Assert.Equal(New Point(300, 200), Cursor.Position)
     Assert.Equal("カーソルを指定ポイント( 300 . 200 )に移動しました。", Balloon())
   End Sub
 
-  <Fact> Public Sub Job06_ActiveWindowHotkeyCentresOnForegroundWindow()
+  <Fact> Public Sub ActiveWindowHotkeyCentresOnForegroundWindow()
     Config.Actv = True : RegisterActiveWindowHotkey()
     Config.MoveToStartMenu = False : Config.HomePosition = New Point(300, 200)
     Dim f = Focused(New String("w"c, 40))
@@ -152,7 +152,7 @@ Partial Public Class ProgramTests
     Config.Actv = False : UnregisterActiveWindowHotkey()
   End Sub
 
-  <Fact> Public Sub Job07_DisplayChangeRecomputesHomeAndEdges()
+  <Fact> Public Sub DisplayChangeRecomputesHomeAndEdges()
     Config.MoveToStartMenu = True
     Screens(New Rectangle(0, 0, 1000, 1080), New Rectangle(0, 0, 1000, 1040))
     Run(Sub() Assert.True(New MsgFltr().PreFilterMessage(Message.Create(IntPtr.Zero, &H7E, IntPtr.Zero, IntPtr.Zero))))
@@ -166,7 +166,7 @@ Partial Public Class ProgramTests
     Assert.Equal(New Point(300, 200), Config.HomePosition)
   End Sub
 
-  <Fact> Public Sub Job07_HomeIsTheMiddleOfTheFirstUncoveredStrip()
+  <Fact> Public Sub HomeIsTheMiddleOfTheFirstUncoveredStrip()
     For Each c In {(New Rectangle(60, 0, 1860, 1080), New Point(30, 20)), (New Rectangle(0, 0, 1860, 1080), New Point(1890, 20)),
                    (New Rectangle(0, 40, 1920, 1040), New Point(20, 20)), (New Rectangle(0, 0, 1920, 1040), New Point(20, 1060)),
                    (Full, New Point(0, 0))}
@@ -179,7 +179,7 @@ Partial Public Class ProgramTests
     Screens(Full, Full)
   End Sub
 
-  <Fact> Public Sub Job08_SettingsWindowShowsSavedSettingsAndPicksAPoint()
+  <Fact> Public Sub SettingsWindowShowsSavedSettingsAndPicksAPoint()
     Config.NoWarpWhileAlt = True : Config.HotkeyEnabled = True : Config.MoveToStartMenu = False
     Config.Hotkey = Keys.Q : Config.AWkys = Keys.Down : Config.HomePosition = New Point(300, 200) : Config.Wint = 80
     Dim f = OpenSettings()
@@ -198,7 +198,7 @@ Partial Public Class ProgramTests
     Run(Sub() f.Close())
   End Sub
 
-  <Fact> Public Sub Job08_UnknownKeyShowsZAndSensitivityMapsBothWays()
+  <Fact> Public Sub UnknownKeyShowsZAndSensitivityMapsBothWays()
     Config.Hotkey = Keys.F5 : Config.Wint = 999
     Dim f = OpenSettings()
     Assert.Equal("Z", f.CursorHomeKeyCombo.Text)
@@ -216,7 +216,7 @@ Partial Public Class ProgramTests
     Assert.Equal(480, WarpInterval)
   End Sub
 
-  <Fact> Public Sub Job09_OkSavesChangesAndRegistersHotkeys()
+  <Fact> Public Sub OkSavesChangesAndRegistersHotkeys()
     Assert.False(Taken(Keys.Q) Or Taken(Keys.B))
     Dim f = OpenSettings()
     Run(Sub()
@@ -232,7 +232,7 @@ Partial Public Class ProgramTests
     Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Run").GetValue("CurNavi"))
   End Sub
 
-  <Fact> Public Sub Job09_OkWithNothingChangedJustCloses()
+  <Fact> Public Sub OkWithNothingChangedJustCloses()
     File.SetLastWriteTime(ConfigFile, New Date(2000, 1, 1))
     Dim f = OpenSettings()
     Run(Sub() f.OKBtn.PerformClick())
@@ -240,7 +240,7 @@ Partial Public Class ProgramTests
     Assert.Equal(2000, File.GetLastWriteTime(ConfigFile).Year)
   End Sub
 
-  <Fact> Public Sub Job09_ChkCollectsEveryErrorInOneMessage()
+  <Fact> Public Sub ChkCollectsEveryErrorInOneMessage()
     Screens(Full, Full)
     Dim f = OpenSettings()
     Dim left = " 左からの位置は 0 ～ 1920の間の値を入力してください。" & vbCrLf, top = " 上からの位置は 0 ～ 1080の間の値を入力してください。" & vbCrLf
@@ -258,7 +258,7 @@ Partial Public Class ProgramTests
     Run(Sub() f.CanBtn.PerformClick())
   End Sub
 
-  <Fact> Public Sub Job10_CancelWithChangesAsksAndRestoresLiveSensitivity()
+  <Fact> Public Sub CancelWithChangesAsksAndRestoresLiveSensitivity()
     Dim f = OpenSettings()
     Run(Sub() Slide(f, 5))
     Assert.Equal({80.0, 80.0}, {WarpInterval, WarpTimer.Interval})
@@ -273,7 +273,7 @@ Partial Public Class ProgramTests
     Assert.Equal({480.0, 480.0}, {WarpInterval, WarpTimer.Interval})
   End Sub
 
-  <Fact> Public Sub Job12_AutoStartOnWritesTheRunValue()
+  <Fact> Public Sub AutoStartOnWritesTheRunValue()
     Dim f = OpenSettings()
     Run(Sub()
           f.AutoStartCheckBox.Checked = True
@@ -283,7 +283,7 @@ Partial Public Class ProgramTests
     Assert.Equal(Application.ExecutablePath, runKey.GetValue("CurNavi"))
   End Sub
 
-  <Fact> Public Sub Job13_ExitEndsTheLoopAndReleasesHotkeys()
+  <Fact> Public Sub ExitEndsTheLoopAndReleasesHotkeys()
     Assert.True(Taken(Keys.Q))
     Click(2)
     Assert.True(main.Join(5000))
